@@ -499,7 +499,7 @@ Public Class frmMain
                     cmdSetv3TrackerViewer.PerformClick()
                 End If
 
-                If applicationData.Value.Name.ToLower.Contains("{F6349E2D-3BB4-4E04-ACC9-FCC6B1A25D27}_is1") Then
+                If applicationData.Value.Name.ToLower.Contains("{F6349E2D-3BB4-4E04-ACC9-FCC6B1A25D27}_is1".ToLower) Then
                     ' Select the current item
                     listboxInstalledApplications.SelectedIndex = lIndex
                     cmdSetv3TrackerViewer.PerformClick()
@@ -541,6 +541,8 @@ Public Class frmMain
                     Case "autov4repair"
                         Call LogEvent("ValidateArguments() -- Operating mode has been set to 'AutoV4Repair'")
                         iMode = eAutoMode.AutoV4Repair
+                    Case Else
+                        Call LogEvent("ValidateArguments() -- Error: Unknown argument '" & sArguments(1) & "'")
                 End Select
             ElseIf sArguments.Count > 2 Then
                 iMode = eAutoMode.Invalid
