@@ -10,7 +10,7 @@ Public Class PrinterManagement
     ''' </summary>
     Public Sub RemovePrinterDevice(sPrinterName As String)
         Using regPrinters As RegistryKey = Registry.LocalMachine.OpenSubKey(PrintKey & "\Printers", True)
-            If regPrinters Is Nothing OrElse regPrinters.OpenSubKey(sPrinterName) Is Nothing Then
+            If regPrinters Is Nothing OrElse Not regPrinters.GetSubKeyNames().Contains(sPrinterName, StringComparer.OrdinalIgnoreCase) Then
                 Call LogEvent("RemovePrinterDevice() -- Printer not found: " & sPrinterName)
             Else
                 regPrinters.DeleteSubKeyTree(sPrinterName)

@@ -14,14 +14,15 @@ Public Module Machine
 
     Public ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "landedex-tests-" & Guid.NewGuid().ToString("N"))
     Public ReadOnly ProgramFiles As String = Path.Combine(Root, "ProgramFiles")
-    Public ReadOnly ViewerUninstaller As String = Path.Combine(FindStubs(), "unins000.exe")
+    Private ReadOnly msStubs As String = FindStubs()
+    Public ReadOnly ViewerUninstaller As String = Path.Combine(msStubs, "unins000.exe")
     Private ReadOnly msRegistryStore As String = Path.Combine(Root, "registry")
 
     Sub New()
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", msRegistryStore)
         Environment.SetEnvironmentVariable("TMPDIR", Root)
         Environment.SetEnvironmentVariable("ProgramFiles", ProgramFiles)
-        Environment.SetEnvironmentVariable("PATH", FindStubs() & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+        Environment.SetEnvironmentVariable("PATH", msStubs & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
     End Sub
 
     Private Function FindStubs() As String
