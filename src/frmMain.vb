@@ -188,22 +188,25 @@ Public Class frmMain
 
             ' 3rd Step
             objProcess = Nothing
-            objProcess = New Process()
-            bwV3.ReportProgress(3)
-            Call LogEvent("bwV3_DoWork() -- Attempting to remove Suite v3-Tracker Viewer (" & sTrackerViewerPath & ")")
-            sTrackerViewerPath = sTrackerViewerPath
+            ' Check if the Tracker viewer is installed, if so remove. If not, skip
+            If sTrackerViewerPath <> "" Then
+                objProcess = New Process()
+                bwV3.ReportProgress(3)
+                Call LogEvent("bwV3_DoWork() -- Attempting to remove Suite v3-Tracker Viewer (" & sTrackerViewerPath & ")")
+                sTrackerViewerPath = sTrackerViewerPath
 
-            With objProcess
-                ' The whole viewer path is the executable here, with no splitting. The stored
-                ' value must therefore be an executable path with no arguments of its own.
-                .StartInfo.FileName = sTrackerViewerPath
-                .StartInfo.Arguments = "/silent /norestart"
-                .Start()
-                .WaitForExit()
-                .Close()
-            End With
+                With objProcess
+                    ' The whole viewer path is the executable here, with no splitting. The stored
+                    ' value must therefore be an executable path with no arguments of its own.
+                    .StartInfo.FileName = sTrackerViewerPath
+                    .StartInfo.Arguments = "/silent /norestart"
+                    .Start()
+                    .WaitForExit()
+                    .Close()
+                End With
 
-            Call LogEvent("bwV3_DoWork() -- Removed Suite v3-Tracker Viewer")
+                Call LogEvent("bwV3_DoWork() -- Removed Suite v3-Tracker Viewer")
+            End If
 
             '5th cleanup Version 3 Office 2013 Addins
             objProcess = Nothing
@@ -614,24 +617,25 @@ Public Class frmMain
 
         Try
             '== "ProfileImagePath" in the registry is not expanded and gives us the name of the user profile
-            Dim regProfiles As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion\ProfileList")
+            Using regProfiles As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion\ProfileList")
 
-            ' If the ProfileList key cannot be opened, regProfiles is Nothing. The exception is
-            ' then caught and an empty list is returned with the error flag set.
-            For Each profile As String In regProfiles.GetSubKeyNames()
-                Dim regProfile As Microsoft.Win32.RegistryKey = regProfiles.OpenSubKey(profile)
-                Try
-                    Dim sProfilePath As String = DirectCast(regProfile.GetValue("ProfileImagePath"), String)
-                    Dim sProfile As String = System.IO.Path.GetFileNameWithoutExtension(sProfilePath)
+                ' If the ProfileList key cannot be opened, regProfiles is Nothing. The exception is
+                ' then caught and an empty list is returned with the error flag set.
+                For Each profile As String In regProfiles.GetSubKeyNames()
+                    Dim regProfile As Microsoft.Win32.RegistryKey = regProfiles.OpenSubKey(profile)
+                    Try
+                        Dim sProfilePath As String = DirectCast(regProfile.GetValue("ProfileImagePath"), String)
+                        Dim sProfile As String = System.IO.Path.GetFileName(sProfilePath)
 
-                    '== Add user profile
-                    opUsers.Add(sProfile)
-                Finally
-                    ' An exception for one profile still disposes its key, then ends the loop. The
-                    ' profiles gathered so far are still returned.
-                    If regProfile IsNot Nothing Then CType(regProfile, IDisposable).Dispose()
-                End Try
-            Next
+                        '== Add user profile
+                        opUsers.Add(sProfile)
+                    Finally
+                        ' An exception for one profile still disposes its key, then ends the loop. The
+                        ' profiles gathered so far are still returned.
+                        If regProfile IsNot Nothing Then CType(regProfile, IDisposable).Dispose()
+                    End Try
+                Next
+            End Using
         Catch ex As Exception
             moErrorOccurred = True
             Call LogEvent("GetUserProfiles() -- Error: " & ex.Message)

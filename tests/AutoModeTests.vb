@@ -27,6 +27,20 @@ Public Class AutoModeTests
         Assert.Empty(oRun.Records)
     End Sub
 
+    <Fact>
+    Public Sub AutoV3CleanupSkipsAMissingViewerAndNamesEachProfileInFull()
+        PrepareMachine()
+        Registry.LocalMachine.DeleteSubKeyTree(UninstallKey & ViewerKeyName)
+        Using regProfile As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion\ProfileList\S-1-5-21-1001")
+            regProfile.SetValue("ProfileImagePath", "C:\Users\john.smith")
+        End Using
+        Dim oRun = RunProgram("AutoV3Cleanup")
+
+        Assert.Equal({"MsiExec.exe /X{A3} /passive", "MsiExec.exe /x{C3} /passive"}, oRun.Records)
+        Assert.Contains("bwV3_RunWorkerCompleted() -- Suite v3 and components are removed", oRun.Log)
+        Assert.Contains("CleanUpUserProfiles() -- Profile: 'john.smith' did not need cleaning.", oRun.Log)
+    End Sub
+
     <Theory>
     <InlineData("Bogus", "ValidateArguments() -- Error: Unknown argument 'Bogus'")>
     <InlineData("AutoAll AutoV4Repair", "ValidateArguments() -- Error: There are too many arguments")>
