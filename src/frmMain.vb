@@ -193,7 +193,6 @@ Public Class frmMain
                 objProcess = New Process()
                 bwV3.ReportProgress(3)
                 Call LogEvent("bwV3_DoWork() -- Attempting to remove Suite v3-Tracker Viewer (" & sTrackerViewerPath & ")")
-                sTrackerViewerPath = sTrackerViewerPath
 
                 With objProcess
                     ' The whole viewer path is the executable here, with no splitting. The stored
@@ -632,7 +631,7 @@ Public Class frmMain
                     Finally
                         ' An exception for one profile still disposes its key, then ends the loop. The
                         ' profiles gathered so far are still returned.
-                        If regProfile IsNot Nothing Then CType(regProfile, IDisposable).Dispose()
+                        If regProfile IsNot Nothing Then regProfile.Dispose()
                     End Try
                 Next
             End Using
