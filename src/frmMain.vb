@@ -524,10 +524,10 @@ Public Class frmMain
 
     ''' <summary>
     ''' Argument 0 is the executable path, so a count of 2 means exactly one user argument. An
-    ''' unknown word, or no argument at all, leaves iMode at 0, which is Invalid.
+    ''' unknown word, or no argument at all, leaves iMode at Invalid.
     ''' </summary>
     Private Function ValidateArguments(sArguments() As String) As eAutoMode
-        Dim iMode As Integer = 0
+        Dim iMode As Integer = eAutoMode.Invalid
         Dim sMode As String
 
         Try
