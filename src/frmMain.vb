@@ -574,19 +574,19 @@ Public Class frmMain
             ' logged.
             If opUsers.Count > 0 Then
                 ' Get the current users profile
-                Dim sProgramFilesFolder As String
+                Dim sProgramsFolder As String
                 Dim oProfileFolder As DirectoryInfo
                 Dim sProfileName As String
-                sProgramFilesFolder = Environment.GetFolderPath(Environment.SpecialFolder.UserProfile)
-                oProfileFolder = New DirectoryInfo(sProgramFilesFolder)
+                sProgramsFolder = Environment.GetFolderPath(Environment.SpecialFolder.UserProfile)
+                oProfileFolder = New DirectoryInfo(sProgramsFolder)
                 sProfileName = oProfileFolder.Name
                 ' The Programs folder is the current user's Start Menu Programs folder. It is not
                 ' Program Files.
-                sProgramFilesFolder = Environment.GetFolderPath(Environment.SpecialFolder.Programs)
-                sProgramFilesFolder = sProgramFilesFolder.Replace(sProfileName, sUSER)
+                sProgramsFolder = Environment.GetFolderPath(Environment.SpecialFolder.Programs)
+                sProgramsFolder = sProgramsFolder.Replace(sProfileName, sUSER)
                 ' Loop through each profile
                 For Each sUserName As String In opUsers
-                    Dim sUserPath As String = sProgramFilesFolder.Replace(sUSER, sUserName)
+                    Dim sUserPath As String = sProgramsFolder.Replace(sUSER, sUserName)
                     Dim userDirectoryInfo As New DirectoryInfo(sUserPath & "\LandeDex Suite 3")
 
                     '== Remove branding folder if it exists
