@@ -1,4 +1,4 @@
-''' <summary>Jobs 4 to 7: the built program started with a command-line word.</summary>
+''' <summary>The built program started with a command-line word.</summary>
 Public Class AutoModeTests
 
     <Theory>

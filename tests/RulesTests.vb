@@ -1,4 +1,4 @@
-''' <summary>The rules that the jobs rest on, on the temporary registry and folders.</summary>
+''' <summary>The rules that the removal and the repair rest on, on the temporary registry and folders.</summary>
 Public Class RulesTests
 
     <Fact>

@@ -1,6 +1,6 @@
 Imports System.Threading
 
-''' <summary>Jobs 1 to 3: the main window as a user works it.</summary>
+''' <summary>The main window as a user works it.</summary>
 Public Class WindowTests
 
     <Fact>
